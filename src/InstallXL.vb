@@ -129,8 +129,8 @@ Public Class InstallXL
     End Sub
 
     Private Function DownloadLanraLorInstall(ByVal InstallPath As String) As Boolean
-        DownloadFileDlg.DownloadLbl.Text = "Downloading: LanraLor4 Installation Program"
-        DownloadFileDlg.DownloadPB.Value = 0
+        DownloadFileDialog.DownloadLbl.Text = "Downloading: LanraLor4 Installation Program"
+        DownloadFileDialog.DownloadPB.Value = 0
 
         DownloadFileDialog.Show()
         Application.DoEvents()

@@ -1,0 +1,36 @@
+Imports System.IO
+Imports Microsoft.Win32
+
+Public Class DriverTests
+    Inherits JobTest
+
+    <Fact>
+    Public Sub InstallRunsTheInstallerAndDisablesItsLink()
+        Dim window As InstallXL = OpenWindow()
+        ClickLink(window, window.InstallAudioDriverLLbl)
+
+        Assert.True(Support.HelperFunctions.IsLanraLorDriverInstalled())
+        Assert.False(window.InstallAudioDriverLLbl.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub UninstallRemovesTheDriverAndAsksForARestart()
+        Using devices As RegistryKey = Registry.LocalMachine.CreateSubKey(ServicesKey & "casat3\Enum")
+            devices.SetValue("Count", 1)
+        End Using
+        Dim window As InstallXL = OpenWindow()
+
+        Assert.True(ClosesMessageBox("Driver Uninstalled", Sub() ClickLink(window, window.UninstallAudioDriverLLbl)))
+        Assert.False(KeyExists("casat3"))
+    End Sub
+
+    <Fact>
+    Public Sub AMissingInstallerIsAFileCopyError()
+        Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim window As InstallXL = OpenWindow()
+
+        Assert.True(ClosesMessageBox("File Copy Error", Sub() ClickLink(window, window.InstallAudioDriverLLbl)))
+        Assert.False(KeyExists("casat3"))
+    End Sub
+
+End Class
