@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Microsoft.Win32
 
 Public Class DriverTests
     Inherits JobTest
@@ -15,9 +14,7 @@ Public Class DriverTests
 
     <Fact>
     Public Sub UninstallRemovesTheDriverAndAsksForARestart()
-        Using devices As RegistryKey = Registry.LocalMachine.CreateSubKey(ServicesKey & "casat3\Enum")
-            devices.SetValue("Count", 1)
-        End Using
+        SetDriverDeviceCount(1)
         Dim window As InstallXL = OpenWindow()
 
         Assert.True(ClosesMessageBox("Driver Uninstalled", Sub() ClickLink(window, window.UninstallAudioDriverLLbl)))

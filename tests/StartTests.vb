@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 Public Class StartTests
     Inherits JobTest
 
@@ -10,9 +8,7 @@ Public Class StartTests
         Assert.False(window.UninstallAudioDriverLLbl.Enabled)
 
         For Each count As Integer In {0, 1}
-            Using devices As RegistryKey = Registry.LocalMachine.CreateSubKey(ServicesKey & "casat3\Enum")
-                devices.SetValue("Count", count)
-            End Using
+            SetDriverDeviceCount(count)
             window = OpenWindow()
             Assert.Equal(count = 0, window.InstallAudioDriverLLbl.Enabled)
             Assert.Equal(count = 1, window.UninstallAudioDriverLLbl.Enabled)

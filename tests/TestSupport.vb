@@ -83,6 +83,13 @@ Public MustInherit Class JobTest
         End Using
     End Sub
 
+    ''' <summary>Records the driver's devices where IsLanraLorDriverInstalled reads them.</summary>
+    Protected Shared Sub SetDriverDeviceCount(ByVal count As Integer)
+        Using devices As RegistryKey = Registry.LocalMachine.CreateSubKey(ServicesKey & "casat3\Enum")
+            devices.SetValue("Count", count)
+        End Using
+    End Sub
+
     Protected Shared Function KeyExists(ByVal name As String) As Boolean
         Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(ServicesKey & name)
             Return key IsNot Nothing
