@@ -44,6 +44,7 @@ Public Class ApplicationTests
         Dim window As InstallXL = OpenWindow()
 
         Assert.True(ClosesMessageBox("Download Error", Sub() ClickLink(window, window.InstallLanraLorLLbl)))
+        Assert.True(window.IsDisposed)
         Assert.False(KeyExists("LanraLorSvc"))
     End Sub
 

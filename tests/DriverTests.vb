@@ -27,6 +27,7 @@ Public Class DriverTests
         Dim window As InstallXL = OpenWindow()
 
         Assert.True(ClosesMessageBox("File Copy Error", Sub() ClickLink(window, window.InstallAudioDriverLLbl)))
+        Assert.True(window.IsDisposed)
         Assert.False(KeyExists("casat3"))
     End Sub
 

@@ -1,4 +1,5 @@
 Public Class PreRequisitesDialogTests
+    Inherits JobTest
 
     <Fact>
     Public Sub EachButtonEndsTheDialogWithItsResult()

@@ -20,6 +20,15 @@ Public MustInherit Class JobTest
     Private ReadOnly hadApplicationFolder As Boolean = Directory.Exists(ApplicationFolder)
     Private ReadOnly windows As New List(Of Form)
 
+    ' Application.Exit, which the program calls on its error paths, posts its quit to the thread
+    ' that first used Windows Forms: a thread of its own, which then ends, keeps that quit from
+    ' ending a later test's dialog.
+    Shared Sub New()
+        Dim first As New Threading.Thread(AddressOf Application.DoEvents)
+        first.Start()
+        first.Join()
+    End Sub
+
     Protected Sub New()
         For Each name As String In {"casat3", "LanraLorSvc"}
             Using key As RegistryKey = Registry.LocalMachine.OpenSubKey(ServicesKey & name)
