@@ -3,7 +3,8 @@ Imports System.IO
 Public Class ApplicationTests
     Inherits JobTest
 
-    Private Shared ReadOnly SetupStandIn As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "storage/lanralor-public/applications/release4/setup.exe")
+    Private Const SetupObject As String = "lanralor-public/applications/release4/setup.exe"
+    Private Shared ReadOnly SetupStandIn As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "storage", SetupObject)
     Private ReadOnly savedSetting As String = Environment.GetEnvironmentVariable("CLOUD_STORAGE_URL")
     Private ReadOnly storage As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
 
@@ -20,7 +21,7 @@ Public Class ApplicationTests
 
     <Fact>
     Public Sub InstallDownloadsAndRunsTheSetup()
-        Dim setup As String = Path.Combine(storage, "lanralor-public/applications/release4/setup.exe")
+        Dim setup As String = Path.Combine(storage, SetupObject)
         Directory.CreateDirectory(Path.GetDirectoryName(setup))
         File.Copy(SetupStandIn, setup)
         Dim window As InstallXL = OpenWindow()
