@@ -51,7 +51,9 @@ Public Class InstallXL
         driverLoaded = Support.HelperFunctions.IsLanraLorDriverInstalled()
         If driverLoaded Then
             InstallAudioDriverLLbl.Enabled = False
+            UninstallAudioDriverLLbl.Enabled = True
         Else
+            InstallAudioDriverLLbl.Enabled = True
             UninstallAudioDriverLLbl.Enabled = False
         End If
 
@@ -74,6 +76,7 @@ Public Class InstallXL
             End With
 
             WaitProcessCompletion(proc)
+            proc.Dispose()
         End If
     End Sub
 
@@ -104,6 +107,7 @@ Public Class InstallXL
             End With
 
             WaitProcessCompletion(proc)
+            proc.Dispose()
         End If
     End Sub
 
@@ -123,6 +127,7 @@ Public Class InstallXL
             End With
 
             WaitProcessCompletion(proc)
+            proc.Dispose()
 
             MessageBox.Show("The LanraLor XL Audio Driver has been uninstalled." & vbCrLf & vbCrLf & "You must now restart your computer to complete the operation.", "Driver Uninstalled", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
@@ -214,6 +219,7 @@ Public Class InstallXL
             End With
 
             WaitProcessCompletion(proc)
+            proc.Dispose()
         Else
             MessageBox.Show("Unable to find file: " & strCTFolder, "Unable to uninstall LanraLor", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If

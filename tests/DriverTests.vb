@@ -4,12 +4,13 @@ Public Class DriverTests
     Inherits JobTest
 
     <Fact>
-    Public Sub InstallRunsTheInstallerAndDisablesItsLink()
+    Public Sub InstallRunsTheInstallerAndSwapsTheDriverLinks()
         Dim window As InstallXL = OpenWindow()
         ClickLink(window, window.InstallAudioDriverLLbl)
 
         Assert.True(Support.HelperFunctions.IsLanraLorDriverInstalled())
         Assert.False(window.InstallAudioDriverLLbl.Enabled)
+        Assert.True(window.UninstallAudioDriverLLbl.Enabled)
     End Sub
 
     <Fact>
@@ -19,6 +20,8 @@ Public Class DriverTests
 
         Assert.True(ClosesMessageBox("Driver Uninstalled", Sub() ClickLink(window, window.UninstallAudioDriverLLbl)))
         Assert.False(KeyExists("casat3"))
+        Assert.True(window.InstallAudioDriverLLbl.Enabled)
+        Assert.False(window.UninstallAudioDriverLLbl.Enabled)
     End Sub
 
     <Fact>

@@ -114,7 +114,9 @@ Module HelperFunctions
                 ' The first two path segments name the hive and the root subKey that is already
                 ' open. For "HKEY_LOCAL_MACHINE\SYSTEM\A\B", only A and B are created.
                 For i = 2 To names.Length - 1
+                    Dim parentKey As RegistryKey = regkey
                     regkey = regkey.CreateSubKey(names(i), RegistryKeyPermissionCheck.ReadWriteSubTree)
+                    parentKey.Close()
 
                     If Not regkey Is Nothing Then
                         ' Value was found. Get new key.
@@ -166,7 +168,9 @@ Module HelperFunctions
             For i = 2 To names.Length - 1
                 ' Segments are skipped as when writing, so the path must begin with the hive and
                 ' the subKey.
+                Dim parentKey As RegistryKey = regkey
                 regkey = regkey.OpenSubKey(names(i), False)
+                parentKey.Close()
 
                 If Not regkey Is Nothing Then
                     ' Value was found. Get new key.
