@@ -201,18 +201,18 @@ Public Class InstallXL
     End Sub
 
     Private Sub UninstallLanraLorLLbl_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles UninstallLanraLorLLbl.LinkClicked
-        Dim strCTFolder As String
+        Dim strUninstallPath As String
 
         If Me.PlatformType() = InstallXL.PlatformTypeEnum.x86 Then
-            strCTFolder = My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\DordaLix\LanraLor2\Uninstall.cmd"
+            strUninstallPath = My.Computer.FileSystem.SpecialDirectories.ProgramFiles & "\DordaLix\LanraLor2\Uninstall.cmd"
         Else
-            strCTFolder = My.Computer.FileSystem.SpecialDirectories.ProgramFiles & " (x86)\DordaLix\LanraLor2\Uninstall.cmd"
+            strUninstallPath = My.Computer.FileSystem.SpecialDirectories.ProgramFiles & " (x86)\DordaLix\LanraLor2\Uninstall.cmd"
         End If
 
-        If File.Exists(strCTFolder) Then
+        If File.Exists(strUninstallPath) Then
             Dim proc As New Process
             With proc
-                proc.StartInfo.FileName = strCTFolder
+                proc.StartInfo.FileName = strUninstallPath
                 proc.StartInfo.CreateNoWindow = False
                 proc.StartInfo.UseShellExecute = True
                 proc.Start()
@@ -221,7 +221,7 @@ Public Class InstallXL
             WaitProcessCompletion(proc)
             proc.Dispose()
         Else
-            MessageBox.Show("Unable to find file: " & strCTFolder, "Unable to uninstall LanraLor", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("Unable to find file: " & strUninstallPath, "Unable to uninstall LanraLor", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
