@@ -69,10 +69,10 @@ Public Class InstallXL
 
             Dim proc As New Process
             With proc
-                proc.StartInfo.FileName = tmpPath & "\LanraLorXLDriverInstallation.exe"
-                proc.StartInfo.CreateNoWindow = False
-                proc.StartInfo.UseShellExecute = True
-                proc.Start()
+                .StartInfo.FileName = tmpPath & "\LanraLorXLDriverInstallation.exe"
+                .StartInfo.CreateNoWindow = False
+                .StartInfo.UseShellExecute = True
+                .Start()
             End With
 
             WaitProcessCompletion(proc)
@@ -99,11 +99,11 @@ Public Class InstallXL
 
             Dim proc As New Process
             With proc
-                proc.StartInfo.FileName = tmpPath & "\LanraLorSetup.exe"
-                proc.StartInfo.WorkingDirectory = tmpPath
-                proc.StartInfo.CreateNoWindow = False
-                proc.StartInfo.UseShellExecute = True
-                proc.Start()
+                .StartInfo.FileName = tmpPath & "\LanraLorSetup.exe"
+                .StartInfo.WorkingDirectory = tmpPath
+                .StartInfo.CreateNoWindow = False
+                .StartInfo.UseShellExecute = True
+                .Start()
             End With
 
             WaitProcessCompletion(proc)
@@ -119,11 +119,11 @@ Public Class InstallXL
         Else
             Dim proc As New Process
             With proc
-                proc.StartInfo.FileName = tmpPath & "\LanraLorXLDriverInstallation.exe"
-                proc.StartInfo.Arguments = " /1: /removedrv /s"
-                proc.StartInfo.CreateNoWindow = False
-                proc.StartInfo.UseShellExecute = True
-                proc.Start()
+                .StartInfo.FileName = tmpPath & "\LanraLorXLDriverInstallation.exe"
+                .StartInfo.Arguments = " /1: /removedrv /s"
+                .StartInfo.CreateNoWindow = False
+                .StartInfo.UseShellExecute = True
+                .Start()
             End With
 
             WaitProcessCompletion(proc)
@@ -212,10 +212,10 @@ Public Class InstallXL
         If File.Exists(strUninstallPath) Then
             Dim proc As New Process
             With proc
-                proc.StartInfo.FileName = strUninstallPath
-                proc.StartInfo.CreateNoWindow = False
-                proc.StartInfo.UseShellExecute = True
-                proc.Start()
+                .StartInfo.FileName = strUninstallPath
+                .StartInfo.CreateNoWindow = False
+                .StartInfo.UseShellExecute = True
+                .Start()
             End With
 
             WaitProcessCompletion(proc)
