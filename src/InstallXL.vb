@@ -170,13 +170,13 @@ Public Class InstallXL
         End If
     End Sub
 
-    Delegate Sub UpdateProgressDeleg(ByVal ProgressText As String, ByVal PercentComplete As String)
+    Delegate Sub UpdateProgressDeleg(ByVal ProgressText As String, ByVal PercentComplete As Integer)
 
-    Public Sub UpdateProgress(ByVal ProgressText As String, ByVal PercentComplete As String)
+    Public Sub UpdateProgress(ByVal ProgressText As String, ByVal PercentComplete As Integer)
         With DownloadFileDialog
-            .DownloadPB.Value = CInt(PercentComplete)
+            .DownloadPB.Value = PercentComplete
             .DownloadLbl.Text = ProgressText
-            If CDbl(PercentComplete) = 100 Then
+            If PercentComplete = 100 Then
                 .Close()
             End If
         End With
