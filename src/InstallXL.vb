@@ -11,7 +11,6 @@ Public Class InstallXL
 
     Private driverLoaded As Boolean = False
     Private tmpPath As String = My.Computer.FileSystem.SpecialDirectories.Temp
-    Private DownloadFileDlg As New DownloadFileDialog()
 
 
     Private Function CopyFile(ByVal SrcPath As String, ByVal DestPath As String) As Boolean
